@@ -52,8 +52,9 @@ Public Class UserControl1Tests
     End Sub
 
     <Fact>
-    Public Sub EnterRaisesOnPressEnterAfterTheMessageBoxIsClosed()
+    Public Sub EnterShowsTheBufferThenRaisesOnPressEnterAfterTheBoxIsClosed()
         Dim boxClosed As Boolean = False
+        Dim shown As String = Nothing
         Dim received As String = Nothing
         Dim closeBox As New Timer With {.Interval = 200}
         AddHandler closeBox.Tick,
@@ -61,6 +62,10 @@ Public Class UserControl1Tests
                 Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot host)
                 If box IsNot Nothing Then
                     closeBox.Stop()
+                    ' A Ctrl+C key-down (WM_KEYDOWN, &H100) copies the box's text to the clipboard, a line per part.
+                    Dim copy = Message.Create(box.Handle, &H100, New IntPtr(Keys.Control Or Keys.C), IntPtr.Zero)
+                    box.PreProcessMessage(copy)
+                    shown = Clipboard.GetText()
                     boxClosed = True
                     box.Close()
                 End If
@@ -70,6 +75,7 @@ Public Class UserControl1Tests
         closeBox.Start()
         Click("Button3")
         closeBox.Dispose()
+        Assert.Contains("AB", shown.Split(ControlChars.Lf))
         Assert.Equal("AB", received)
     End Sub
 End Class
